@@ -1,11 +1,13 @@
 Public Class Form3
 
     Public settei_ok = 0
+    ' True from the click on OK until the dialog has closed.
+    Private ok_oshita As Boolean = False
 
     Private Sub TextBox1_KeyDown(sender As Object, e As System.Windows.Forms.KeyEventArgs) Handles TextBox1.KeyDown
 
-        ' The current hotkey is released before any key is read and is registered again only when
-        ' OK is clicked.
+        ' The current hotkey is released before any key is read and is registered again when the
+        ' dialog closes, by OK or otherwise.
         Form1.UnregisterHotKey(Form1.Handle, Form1.hotkeyID)
         define_shortcut_key(e)
 
@@ -15,12 +17,14 @@ Public Class Form3
 
         ' settei_ok stays 1 after an accepted combination, so its key-up keeps the shortcut. A
         ' later press with modifiers but no letter sets it to 0, and the next key-up clears the
-        ' shortcut to "設定なし".
+        ' shortcut to "設定なし", with no modifier flags and no key.
         If settei_ok = 0 Then
 
             TextBox1.Text = "設定なし"
             Form1.shortcut_key = "設定なし"
             Form1.Label3.Text = "設定なし"
+            Form1.hotkey_tokushu = 0
+            Form1.hotkey_general = Keys.None
 
         End If
 
@@ -283,8 +287,19 @@ Public Class Form3
         ' this dialog, whatever Form1 already held is used.
         Form1.RegisterHotKey(Form1.Handle, Form1.hotkeyID, Form1.hotkey_tokushu, Form1.hotkey_general)
 
+        ok_oshita = True
         Me.Close()
 
+
+    End Sub
+
+    ' Closed without OK (the title bar's close button): register what Form1 now holds, as OK does.
+    Private Sub Form3_FormClosed(sender As Object, e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
+
+        If Not ok_oshita Then
+            Form1.RegisterHotKey(Form1.Handle, Form1.hotkeyID, Form1.hotkey_tokushu, Form1.hotkey_general)
+        End If
+        ok_oshita = False
 
     End Sub
 

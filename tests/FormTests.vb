@@ -29,6 +29,29 @@ Public Class FormTests
         Return dialog
     End Function
 
+    ' The user32 stand-in prints each hotkey call to standard error: this returns what an action printed.
+    Declare Function dup Lib "libc" (ByVal fd As Integer) As Integer
+    Declare Function dup2 Lib "libc" (ByVal oldfd As Integer, ByVal newfd As Integer) As Integer
+    Declare Function creat Lib "libc" (ByVal path As String, ByVal mode As Integer) As Integer
+    Declare Function close Lib "libc" (ByVal fd As Integer) As Integer
+
+    Private Shared Function HotkeyCalls(action As Action) As String
+        Dim log = IO.Path.GetTempFileName()
+        Dim stderr = dup(2)
+        Dim file = creat(log, &O600)
+        dup2(file, 2)
+        close(file)
+        Try
+            action()
+        Finally
+            dup2(stderr, 2)
+            close(stderr)
+        End Try
+        Dim calls = IO.File.ReadAllText(log)
+        IO.File.Delete(log)
+        Return calls
+    End Function
+
     <Fact>
     Public Sub MainFormShowsNoShortcutAndItsButtonOpensTheDialog()
         Main.Show()
@@ -53,6 +76,22 @@ Public Class FormTests
         Assert.Equal(Keys.A, Main.hotkey_general)
         dialog.Button1.PerformClick()
         Assert.False(dialog.Visible)
+
+        ' Opened from the main window twice, closed by OK and then by the title bar's close button instead of
+        ' OK: the shown shortcut is registered each time.
+        Dim closings As New Queue(Of Action)({Sub() dialog.Button1.PerformClick(), Sub() dialog.Close()})
+        Dim calls = ""
+        dialog = TouLoveCap.My.MyProject.Forms.Form3
+        Dim pressAndClose = Sub()
+                                OpenAndPress(Keys.Q Or Keys.Control)
+                                closings.Dequeue()()
+                            End Sub
+        AddHandler dialog.VisibleChanged, Sub() If dialog.Visible Then calls &= HotkeyCalls(pressAndClose)
+        Main.Show()
+        Main.Button1.PerformClick()
+        Main.Button1.PerformClick()
+        Dim registered = "UnregisterHotKey id=1" & vbLf & "RegisterHotKey id=1 modifiers=2 key=81" & vbLf
+        Assert.Equal(registered & registered, calls)
     End Sub
 
     <Fact>
@@ -82,6 +121,8 @@ Public Class FormTests
         Assert.Equal("設定なし", dialog.TextBox1.Text)
         Assert.Equal("設定なし", Main.Label3.Text)
         Assert.Equal("設定なし", Main.shortcut_key)
+        Assert.Equal(0, Main.hotkey_tokushu)
+        Assert.Equal(Keys.None, Main.hotkey_general)
         dialog.Close()
     End Sub
 
