@@ -303,10 +303,7 @@ Public Class Form3
 
     End Sub
 
-    ''' <summary>
-    ''' Handles Shown, not Load, despite the name.
-    ''' </summary>
-    Private Sub Form3_Load(sender As Object, e As System.EventArgs) Handles Me.Shown
+    Private Sub Form3_Shown(sender As Object, e As System.EventArgs) Handles Me.Shown
 
         TextBox1.Text = Form1.shortcut_key
 
