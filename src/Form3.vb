@@ -57,8 +57,7 @@ Public Class Form3
                 ' key_hanbetu only returns Keys member names A to Z, so this Parse cannot fail
                 ' once the empty check has passed. Keys.A is 65, the same number as the
                 ' virtual-key code for A.
-                Dim buff_key As Keys = CType(System.[Enum].Parse(GetType(Keys), key_hanbetu(e)), Keys)
-                Form1.hotkey_general = buff_key
+                Form1.hotkey_general = CType(System.[Enum].Parse(GetType(Keys), key_hanbetu(e)), Keys)
 
             Else
 
@@ -81,8 +80,7 @@ Public Class Form3
                 settei_ok = 1
 
                 Form1.hotkey_tokushu = 2
-                Dim buff_key As Keys = CType(System.[Enum].Parse(GetType(Keys), key_hanbetu(e)), Keys)
-                Form1.hotkey_general = buff_key
+                Form1.hotkey_general = CType(System.[Enum].Parse(GetType(Keys), key_hanbetu(e)), Keys)
 
             Else
 
@@ -104,8 +102,7 @@ Public Class Form3
                 settei_ok = 1
 
                 Form1.hotkey_tokushu = 1
-                Dim buff_key As Keys = CType(System.[Enum].Parse(GetType(Keys), key_hanbetu(e)), Keys)
-                Form1.hotkey_general = buff_key
+                Form1.hotkey_general = CType(System.[Enum].Parse(GetType(Keys), key_hanbetu(e)), Keys)
 
             Else
 
@@ -126,8 +123,7 @@ Public Class Form3
                 settei_ok = 1
 
                 Form1.hotkey_tokushu = 6
-                Dim buff_key As Keys = CType(System.[Enum].Parse(GetType(Keys), key_hanbetu(e)), Keys)
-                Form1.hotkey_general = buff_key
+                Form1.hotkey_general = CType(System.[Enum].Parse(GetType(Keys), key_hanbetu(e)), Keys)
 
             Else
 
@@ -150,8 +146,7 @@ Public Class Form3
                 settei_ok = 1
 
                 Form1.hotkey_tokushu = 5
-                Dim buff_key As Keys = CType(System.[Enum].Parse(GetType(Keys), key_hanbetu(e)), Keys)
-                Form1.hotkey_general = buff_key
+                Form1.hotkey_general = CType(System.[Enum].Parse(GetType(Keys), key_hanbetu(e)), Keys)
 
             Else
 
@@ -174,8 +169,7 @@ Public Class Form3
                 settei_ok = 1
 
                 Form1.hotkey_tokushu = 3
-                Dim buff_key As Keys = CType(System.[Enum].Parse(GetType(Keys), key_hanbetu(e)), Keys)
-                Form1.hotkey_general = buff_key
+                Form1.hotkey_general = CType(System.[Enum].Parse(GetType(Keys), key_hanbetu(e)), Keys)
 
             Else
 
@@ -198,8 +192,7 @@ Public Class Form3
                 settei_ok = 1
 
                 Form1.hotkey_tokushu = 7
-                Dim buff_key As Keys = CType(System.[Enum].Parse(GetType(Keys), key_hanbetu(e)), Keys)
-                Form1.hotkey_general = buff_key
+                Form1.hotkey_general = CType(System.[Enum].Parse(GetType(Keys), key_hanbetu(e)), Keys)
 
             Else
 
